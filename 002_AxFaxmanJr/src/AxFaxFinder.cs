@@ -1,6 +1,5 @@
 namespace AxFaxmanJr
 {
-    using FaxmanJr;
     using System.Runtime.InteropServices;
     using System.ComponentModel;
     using System;

@@ -4,6 +4,7 @@ namespace FaxmanJr
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
     using System.Runtime.InteropServices.ComTypes;
+    using System.Threading;
 
     /// <summary>
     /// The FaxStatusObj passed in is a live COM interface, so read what you need during the
@@ -72,6 +73,101 @@ namespace FaxmanJr
 		/// </summary>
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(8)]
 		void Ring(out short pnAction);
+    }
+    /// <summary>
+    /// The events of _FaxManJrEvents as .NET events; _FaxManJrEvents_EventProvider connects each
+    /// handler to the component's connection point.
+    /// </summary>
+    [ComEventInterface(typeof(_FaxManJrEvents), typeof(_FaxManJrEvents_EventProvider)), TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+    public interface _FaxManJrEvents_Event
+    {
+        event _FaxManJrEvents_MessageEventHandler Message;
+        event _FaxManJrEvents_NegotiatedParmsEventHandler NegotiatedParms;
+        event _FaxManJrEvents_StartTimeEventHandler StartTime;
+        event _FaxManJrEvents_StatusEventHandler Status;
+        event _FaxManJrEvents_PagesEventHandler Pages;
+        event _FaxManJrEvents_ReceiveFileNameEventHandler ReceiveFileName;
+        event _FaxManJrEvents_EndTimeEventHandler EndTime;
+        event _FaxManJrEvents_CompletionStatusEventHandler CompletionStatus;
+        event _FaxManJrEvents_RingEventHandler Ring;
+    }
+
+    internal sealed partial class _FaxManJrEvents_EventProvider
+    {
+        event _FaxManJrEvents_MessageEventHandler _FaxManJrEvents_Event.Message
+        {
+            add { add_Message(value); }
+            remove { remove_Message(value); }
+        }
+        event _FaxManJrEvents_NegotiatedParmsEventHandler _FaxManJrEvents_Event.NegotiatedParms
+        {
+            add { add_NegotiatedParms(value); }
+            remove { remove_NegotiatedParms(value); }
+        }
+        event _FaxManJrEvents_StartTimeEventHandler _FaxManJrEvents_Event.StartTime
+        {
+            add { add_StartTime(value); }
+            remove { remove_StartTime(value); }
+        }
+        event _FaxManJrEvents_StatusEventHandler _FaxManJrEvents_Event.Status
+        {
+            add { add_Status(value); }
+            remove { remove_Status(value); }
+        }
+        event _FaxManJrEvents_PagesEventHandler _FaxManJrEvents_Event.Pages
+        {
+            add { add_Pages(value); }
+            remove { remove_Pages(value); }
+        }
+        event _FaxManJrEvents_ReceiveFileNameEventHandler _FaxManJrEvents_Event.ReceiveFileName
+        {
+            add { add_ReceiveFileName(value); }
+            remove { remove_ReceiveFileName(value); }
+        }
+        event _FaxManJrEvents_EndTimeEventHandler _FaxManJrEvents_Event.EndTime
+        {
+            add { add_EndTime(value); }
+            remove { remove_EndTime(value); }
+        }
+        event _FaxManJrEvents_CompletionStatusEventHandler _FaxManJrEvents_Event.CompletionStatus
+        {
+            add { add_CompletionStatus(value); }
+            remove { remove_CompletionStatus(value); }
+        }
+        event _FaxManJrEvents_RingEventHandler _FaxManJrEvents_Event.Ring
+        {
+            add { add_Ring(value); }
+            remove { remove_Ring(value); }
+        }
+
+        /// <summary>
+        /// Unadvises every sink still connected and releases the connection point. Errors are
+        /// swallowed, since the source may already be gone.
+        /// </summary>
+        public void Finalize()
+        {
+            Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_FaxManJrEvents_SinkHelper aSink in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            catch (Exception)
+            {
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
+        }
     }
     /// <summary>
     /// Codes from 0x7d0 (OK) run upward through 0x7df, and the 0xbb8-0xbbc group covers file and

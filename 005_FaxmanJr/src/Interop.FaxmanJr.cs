@@ -49,12 +49,13 @@ namespace FaxmanJr
         }
         
         /// <summary>
-        /// The value is passed by ref from the component, but the delegate takes it as out. The
-        /// handler must assign it, and whatever it assigns is what the component sees when this
-        /// call returns.
+        /// The value goes back to the component through out, as the delegate takes it. The handler
+        /// must assign it, and whatever it assigns is what the component sees when this call
+        /// returns; a sink made for another event kind answers 0.
         /// </summary>
-        public void Ring(ref short a)
+        public void Ring(out short a)
         {
+            a = 0;
             if (m_RingDelegate != null)       
                 m_RingDelegate.Invoke(out a);
         }
@@ -722,6 +723,14 @@ namespace FaxmanJr
         /// </summary>
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall), TypeLibFunc((short) 0x40)]
         public virtual extern void _Init([In] short nPort, [In] short nDevFlags);
+        [DispId(1)]
+        public virtual extern short Port { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(2)]
+        public virtual extern short bClass1 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(3)]
+        public virtual extern short bClass2 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(4)]
+        public virtual extern short bClass20 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
     }
 
     // 
@@ -771,6 +780,10 @@ namespace FaxmanJr
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void AutoDetect();
+        [DispId(0)]
+        public virtual extern DeviceDesc this[[In] short nIndex] { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(1)]
+        public virtual extern short DeviceCount { [MethodImpl(MethodImplOptions.InternalCall)] get; }
     }
 
     // 
@@ -805,7 +818,64 @@ namespace FaxmanJr
         /// The wait time is a 32-bit int, unlike the short ring count on Receive.
         /// </summary>
         [DispId(0x26), MethodImpl(MethodImplOptions.InternalCall)]
-        public virtual extern void WaitForEvent([In] int lWaitTime);
+        public virtual extern void WaitForEvent([In] int lWaitTime);        [DispId(1)]
+        public virtual extern string FaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(2)]
+        public virtual extern string FaxName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(3)]
+        public virtual extern string FaxSubject { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(4)]
+        public virtual extern string UserName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(5)]
+        public virtual extern string FaxBanner { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(6)]
+        public virtual extern string FaxCoverPage { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(7)]
+        public virtual extern string FaxComments { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(8)]
+        public virtual extern string UserCompany { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(9)]
+        public virtual extern string FaxCompany { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(10)]
+        public virtual extern string UserFaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(11)]
+        public virtual extern string UserVoiceNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(12)]
+        public virtual extern string FaxUserData { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(13)]
+        public virtual extern string LocalID { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(14)]
+        public virtual extern string FaxFiles { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(15)]
+        public virtual extern short Port { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(17)]
+        public virtual extern FAX_DEV_CLASS Class { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(18)]
+        public virtual extern string DeviceReset { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(19)]
+        public virtual extern string DeviceInit { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(21)]
+        public virtual extern Resolution FaxResolution { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(29)]
+        public virtual extern string ReceiveDir { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        /// <summary>
+        /// Implemented explicitly, since the class's own Status is the _FaxManJrEvents_Event event.
+        /// </summary>
+        [DispId(36)]
+        extern _DEVICE_STAT IFaxManJr.Status { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(37)]
+        public virtual extern int CommHandle { [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(39)]
+        public virtual extern FaxStatusObj StatusObject { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        public virtual extern event _FaxManJrEvents_MessageEventHandler Message;
+        public virtual extern event _FaxManJrEvents_NegotiatedParmsEventHandler NegotiatedParms;
+        public virtual extern event _FaxManJrEvents_StartTimeEventHandler StartTime;
+        public virtual extern event _FaxManJrEvents_StatusEventHandler Status;
+        public virtual extern event _FaxManJrEvents_PagesEventHandler Pages;
+        public virtual extern event _FaxManJrEvents_ReceiveFileNameEventHandler ReceiveFileName;
+        public virtual extern event _FaxManJrEvents_EndTimeEventHandler EndTime;
+        public virtual extern event _FaxManJrEvents_CompletionStatusEventHandler CompletionStatus;
+        public virtual extern event _FaxManJrEvents_RingEventHandler Ring;
     }
 
     // 
@@ -816,6 +886,22 @@ namespace FaxmanJr
     {
         [DispId(5), MethodImpl(MethodImplOptions.InternalCall), TypeLibFunc((short) 0x40)]
         void _Init([In] short nPort, [In] short nDevFlags);
+        /// <summary>
+        /// The bClass members are nonzero for each fax class the device on Port supports.
+        /// </summary>
+        [DispId(1)]
+        short Port { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(2)]
+        short bClass1 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(3)]
+        short bClass2 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(4)]
+        short bClass20 { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+    }
+
+    [ComImport, Guid("A5929EC6-74CF-11D2-BA5E-00002149093D"), CoClass(typeof(DeviceDescClass))]
+    public interface DeviceDesc : IDeviceDesc
+    {
     }
 
     // 
@@ -826,6 +912,18 @@ namespace FaxmanJr
     {
         [DispId(2), MethodImpl(MethodImplOptions.InternalCall)]
         void AutoDetect();
+        /// <summary>
+        /// Indexed from 0 to DeviceCount - 1, in the order the devices were detected.
+        /// </summary>
+        [DispId(0)]
+        DeviceDesc this[[In] short nIndex] { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(1)]
+        short DeviceCount { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+    }
+
+    [ComImport, Guid("A5929EC4-74CF-11D2-BA5E-00002149093D"), CoClass(typeof(FaxFinderClass))]
+    public interface FaxFinder : IFaxFinder
+    {
     }
 
     // 
@@ -849,9 +947,76 @@ namespace FaxmanJr
         [DispId(0x21), MethodImpl(MethodImplOptions.InternalCall)]
         void Listen();
         [DispId(0x26), MethodImpl(MethodImplOptions.InternalCall)]
-        void WaitForEvent([In] int lWaitTime);
+        void WaitForEvent([In] int lWaitTime);        [DispId(1)]
+        string FaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(2)]
+        string FaxName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(3)]
+        string FaxSubject { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(4)]
+        string UserName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(5)]
+        string FaxBanner { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(6)]
+        string FaxCoverPage { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(7)]
+        string FaxComments { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(8)]
+        string UserCompany { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(9)]
+        string FaxCompany { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(10)]
+        string UserFaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(11)]
+        string UserVoiceNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(12)]
+        string FaxUserData { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(13)]
+        string LocalID { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(14)]
+        string FaxFiles { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(15)]
+        short Port { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(17)]
+        FAX_DEV_CLASS Class { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(18)]
+        string DeviceReset { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(19)]
+        string DeviceInit { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(21)]
+        Resolution FaxResolution { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(29)]
+        string ReceiveDir { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(36)]
+        _DEVICE_STAT Status { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(37)]
+        int CommHandle { [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(39)]
+        FaxStatusObj StatusObject { [MethodImpl(MethodImplOptions.InternalCall)] get; }
     }
 
+
+    [ComImport, Guid("07728B4F-6223-11D2-BA57-00002149093D"), CoClass(typeof(FaxmanJrClass))]
+    public interface FaxmanJr : IFaxManJr, _FaxManJrEvents_Event
+    {
+    }
+
+    // 
+    // FaxStatusObj
+    // 
+    /// <summary>
+    /// The status object handed to every event and kept as IFaxManJr.StatusObject.
+    /// CurrentStatusDesc is the text of the current state; ReceiveFileName is set once a received
+    /// fax has been saved.
+    /// </summary>
+    [ComImport, TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible), Guid("5C1E2A4B-7D33-4F0E-9B8A-21E6D0C4F7A3")]
+    public interface FaxStatusObj
+    {
+        [DispId(1)]
+        string CurrentStatusDesc { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(2)]
+        string ReceiveFileName { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+    }
    
     public enum Resolution
     {

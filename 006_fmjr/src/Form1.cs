@@ -377,7 +377,7 @@ namespace fmjr
 		private void mnuDevice_Click(object sender, System.EventArgs e)
 		{
 			short Dctr = 0;
-			DeviceDesc dev = new DeviceDesc();
+			DeviceDesc dev = null;
 	
 			// The Send button stays disabled until at least one device is found, because the early
 			// return below skips enabling it.
@@ -403,7 +403,7 @@ namespace fmjr
 					// so each detected class is added to the text.
 					tbDevice.SelectedText ="Class1 ";
 					mnuClass1.Visible = true;
-					FMJR.Class  = FAX_DEV_CLASS.FCLASS1;
+					FMJR.Class  = FAX_DEV_CLASS.FAX_1;
 					CheckMenu(1);
 				}
 				
@@ -411,7 +411,7 @@ namespace fmjr
 				{
 					tbDevice.SelectedText ="Class2 ";
 					mnuClass2.Visible = true;
-					FMJR.Class  = FAX_DEV_CLASS.FCLASS2;
+					FMJR.Class  = FAX_DEV_CLASS.FAX_2;
 					CheckMenu(2);
 				}
 
@@ -419,7 +419,7 @@ namespace fmjr
 				{
 					tbDevice.SelectedText ="Class20 ";
 					mnuClass20.Visible = true;
-					FMJR.Class  = FAX_DEV_CLASS.FCLASS20;
+					FMJR.Class  = FAX_DEV_CLASS.FAX_20;
 					CheckMenu(20);
 				}
 
@@ -472,7 +472,7 @@ namespace fmjr
 			else
 			{
 				CheckMenu(1);
-				FMJR.Class  = FAX_DEV_CLASS.FCLASS1;
+				FMJR.Class  = FAX_DEV_CLASS.FAX_1;
 			}
 		}
 
@@ -485,7 +485,7 @@ namespace fmjr
 			else
 			{
 				CheckMenu(2);
-				FMJR.Class  = FAX_DEV_CLASS.FCLASS2;
+				FMJR.Class  = FAX_DEV_CLASS.FAX_2;
 			}
 		}
 
@@ -498,7 +498,7 @@ namespace fmjr
 			else
 			{
 				CheckMenu(20);
-				FMJR.Class  = FAX_DEV_CLASS.FCLASS20;
+				FMJR.Class  = FAX_DEV_CLASS.FAX_20;
 			}
 		}
 
