@@ -8,6 +8,7 @@ Partial Public Class Form1
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        Stubs.ActiveXHost.Attach(Me)
 
     End Sub
 

@@ -49,6 +49,7 @@ namespace fmjr
 			// Required for Windows Form Designer support
 			//
 			InitializeComponent();
+			Stubs.ActiveXHost.Attach(this);
 			SetDialog();
 			// Incoming faxes are saved in the application's startup folder.
 			FMJR.ReceiveDir = System.Windows.Forms.Application.StartupPath;
