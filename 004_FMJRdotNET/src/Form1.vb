@@ -162,9 +162,11 @@ Partial Public Class Form1
 
     Private Sub GetCP()
         Dim Fi(1) As System.IO.FileInfo
-        ' Only the system directory is searched, and only file names are added, not full paths.
+        ' Only the system directory is searched, or the program's folder where there is none, and
+        ' only file names are added, not full paths.
         Dim cp() As String = New String(1) {"*.cpe", "*.pg"}
         Dim sdir As String = System.Environment.SystemDirectory
+        If sdir = "" Then sdir = Application.StartupPath
         Dim fread As System.IO.FileInfo
         Dim i As Integer
         Dim di As System.IO.DirectoryInfo
