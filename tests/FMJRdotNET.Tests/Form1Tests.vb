@@ -150,6 +150,25 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub V8_PrintedDocumentBecomesTheFaxDocument()
+        Dim printed As String = Application.StartupPath & "\JRdotNET.fmf"
+        File.WriteAllText(Path.Combine(Spool, "letter.txt"), "printed one" & vbFormFeed & "printed two")
+        Try
+            Until(Function() form.txtFiles.Text <> "", "the printed file")
+            Assert.Equal(printed, form.txtFiles.Text)
+            Assert.True(File.Exists(Path.Combine(Application.StartupPath, "JRdotNET.fmf")))
+            form.cbDevice.PerformClick()
+            form.txtNumber.Text = "5550100"
+            SendAndWait()
+        Finally
+            File.Delete(Path.Combine(Application.StartupPath, "JRdotNET.fmf"))
+        End Try
+        Dim sent As String = Fax("5550100")
+        Assert.Equal(2, Pages(sent))
+        Assert.Contains("printed two", sent)
+    End Sub
+
+    <Fact>
     Public Sub V9_ListenReceivesAndStopEndsListening()
         form.cbDevice.PerformClick()
         form.cbListen.PerformClick()

@@ -50,10 +50,10 @@ namespace FaxTests
         /// <summary>
         /// A file of the test's folder; text pages are split by form feeds.
         /// </summary>
-        protected string File(string name, string text = "")
+        protected string MakeFile(string name, string text = "")
         {
             string path = Path.Combine(Root, name);
-            System.IO.File.WriteAllText(path, text);
+            File.WriteAllText(path, text);
             return path;
         }
 
@@ -63,7 +63,7 @@ namespace FaxTests
         protected string Fax(string number)
         {
             string folder = Path.Combine(Line, number);
-            return Directory.Exists(folder) ? System.IO.File.ReadAllText(Directory.GetFiles(folder).Single()) : "";
+            return Directory.Exists(folder) ? File.ReadAllText(Directory.GetFiles(folder).Single()) : "";
         }
 
         protected static int Pages(string document)

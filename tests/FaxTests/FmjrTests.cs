@@ -104,7 +104,7 @@ namespace FaxTests
         [Fact]
         public void C5_FaxFilesJoinsChosenFilesWithPlus()
         {
-            string a = File("a.fmf"), b = File("b.tif");
+            string a = MakeFile("a.fmf"), b = MakeFile("b.tif");
             ChooseFile(Get<OpenFileDialog>(form, "FO"), a);
             Menu("mnuFaxFile").PerformClick();
             ChooseFile(Get<OpenFileDialog>(form, "FO"), b);
@@ -119,7 +119,7 @@ namespace FaxTests
             System.Collections.Generic.List<string> box = CloseMessageBox();
             Click("cbSend");
             Assert.Equal(new[] { "No Fax File!", "Please select a file to fax or assign a Coverpage." }, box);
-            Box("tbFiles").Text = File("letter.txt", "page one\fpage two\n") + "+" + File("chart.tif");
+            Box("tbFiles").Text = MakeFile("letter.txt", "page one\fpage two\n") + "+" + MakeFile("chart.tif");
             box = CloseMessageBox();
             Click("cbSend");
             Assert.Equal(new[] { "No Fax Number!", "Please enter a fax number." }, box);
@@ -143,7 +143,7 @@ namespace FaxTests
         public void C7_CancelStopsTheFax()
         {
             Click("mnuDevice");
-            Box("tbFiles").Text = File("long.txt", string.Join("\f", Enumerable.Range(1, 10).Select(i => "page " + i)));
+            Box("tbFiles").Text = MakeFile("long.txt", string.Join("\f", Enumerable.Range(1, 10).Select(i => "page " + i)));
             Box("tbFaxNum").Text = "5550100";
             Click("cbSend");
             Until(() => Pages(Fax("5550100")) == 1, "the first page");
@@ -160,30 +160,45 @@ namespace FaxTests
             Menu("menuItem1").PerformClick();
             Assert.Equal(_DEVICE_STAT.DEV_LISTENING, Fmjr.Status);
             string call = Path.Combine(Line, "incoming", "call.txt");
-            System.IO.File.WriteAllText(call, "hello\fworld");
+            File.WriteAllText(call, "hello\fworld");
             Until(() => Box("tbMsg").Text.Contains(".fmf"), "the received file's name");
             string received = Box("tbMsg").Text.Split('\r', '\n').First(l => l.EndsWith(".fmf"));
             Assert.Equal(Application.StartupPath, Path.GetDirectoryName(received));
-            string document = System.IO.File.ReadAllText(received);
-            System.IO.File.Delete(received);
+            string document = File.ReadAllText(received);
+            File.Delete(received);
             Assert.Equal(2, Pages(document));
             Assert.Contains("world", document);
-            Assert.False(System.IO.File.Exists(call));
+            Assert.False(File.Exists(call));
             Until(() => Fmjr.Status == _DEVICE_STAT.DEV_LISTENING, "listening again");
         }
 
         [Fact]
         public void C9_ImportConvertsIntoNewFmfFiles()
         {
-            ChooseFile(Get<OpenFileDialog>(form, "FO"), File("notes.txt", "one\ftwo\fthree"));
+            ChooseFile(Get<OpenFileDialog>(form, "FO"), MakeFile("notes.txt", "one\ftwo\fthree"));
             Menu("mnuImport").PerformClick();
-            ChooseFile(Get<OpenFileDialog>(form, "FO"), File("scan.pdf"));
+            ChooseFile(Get<OpenFileDialog>(form, "FO"), MakeFile("scan.pdf"));
             Menu("mnuImport").PerformClick();
             string[] files = Box("tbFiles").Text.Split('+');
             Assert.Equal(2, files.Length);
             Assert.All(files, f => Assert.EndsWith(".fmf", f));
-            Assert.Equal(3, Pages(System.IO.File.ReadAllText(files[0])));
-            Assert.Contains("scan.pdf", System.IO.File.ReadAllText(files[1]));
+            Assert.Equal(3, Pages(File.ReadAllText(files[0])));
+            Assert.Contains("scan.pdf", File.ReadAllText(files[1]));
+        }
+
+        [Fact]
+        public void C10_PrintedDocumentsAreAddedAsNewFmfFiles()
+        {
+            File.WriteAllText(Path.Combine(Spool, "letter.txt"), "one\ftwo");
+            Until(() => Box("tbFiles").Text != "", "the first printed file");
+            File.WriteAllText(Path.Combine(Spool, "photo.bmp"), "");
+            Until(() => Box("tbFiles").Text.Contains("+"), "the second printed file");
+            string[] files = Box("tbFiles").Text.Split('+');
+            Assert.All(files, f => Assert.Equal(Path.GetTempPath().TrimEnd('/'), Path.GetDirectoryName(f)));
+            Assert.All(files, f => Assert.EndsWith(".fmf", f));
+            Assert.Equal(2, Pages(File.ReadAllText(files[0])));
+            Assert.Contains("photo.bmp", File.ReadAllText(files[1]));
+            Assert.Empty(Directory.GetFiles(Spool));
         }
 
         [Fact]
@@ -193,8 +208,8 @@ namespace FaxTests
             string a = gf.NewName(), b = gf.NewName();
             Assert.EndsWith(".fmf", a);
             Assert.NotEqual(a, b);
-            Assert.False(System.IO.File.Exists(a));
-            Assert.False(System.IO.File.Exists(Path.ChangeExtension(a, ".tmp")));
+            Assert.False(File.Exists(a));
+            Assert.False(File.Exists(Path.ChangeExtension(a, ".tmp")));
         }
     }
 }
