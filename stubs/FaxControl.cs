@@ -143,17 +143,18 @@ namespace Stubs
         {
             if (Status == _DEVICE_STAT.DEV_READY)
                 return;
-            _DEVICE_STAT was = Status;
+            bool faxing = Status != _DEVICE_STAT.DEV_LISTENING;
             steps.Clear();
             autoAnswer = 0;
-            Status = _DEVICE_STAT.DEV_READY;
-            if (was == _DEVICE_STAT.DEV_LISTENING)
-                Raise((s, o) => s.Status(o), "Stopped listening");
-            else
+            if (faxing)
             {
-                Message("Fax cancelled");
-                Raise((s, o) => s.CompletionStatus(o), _FAXERROR.FAXERR_CANCEL.ToString());
+                Then(() =>
+                {
+                    Message("Fax cancelled");
+                    Raise((s, o) => s.CompletionStatus(o), _FAXERROR.FAXERR_CANCEL.ToString());
+                });
             }
+            Become(_DEVICE_STAT.DEV_READY, "Ready");
         }
 
         /// <summary>
@@ -178,11 +179,9 @@ namespace Stubs
         /// </summary>
         public void Listen()
         {
-            Modem modem = Ready();
-            Status = _DEVICE_STAT.DEV_LISTENING;
+            Ready();
             autoAnswer = 0;
-            Raise((s, o) => s.Status(o), "Listening on port " + modem.Port);
-            timer.Start();
+            Become(_DEVICE_STAT.DEV_LISTENING, "Listening");
         }
 
         /// <summary>
@@ -292,8 +291,7 @@ namespace Stubs
         void Receiving(string call)
         {
             rings.Remove(call);
-            Status = _DEVICE_STAT.DEV_RECEIVING;
-            Raise((s, o) => s.Status(o), "Receiving");
+            Become(_DEVICE_STAT.DEV_RECEIVING, "Receiving");
             Then(() => Raise((s, o) => s.StartTime(o), "Started " + DateTime.Now));
             Then(() =>
             {
@@ -345,7 +343,19 @@ namespace Stubs
         void Finish(_FAXERROR code)
         {
             Raise((s, o) => s.CompletionStatus(o), code.ToString());
-            Status = Status == _DEVICE_STAT.DEV_RECEIVING ? _DEVICE_STAT.DEV_LISTENING : _DEVICE_STAT.DEV_READY;
+            if (Status == _DEVICE_STAT.DEV_RECEIVING)
+                Become(_DEVICE_STAT.DEV_LISTENING, "Listening");
+            else
+                Become(_DEVICE_STAT.DEV_READY, "Ready");
+        }
+
+        /// <summary>
+        /// The control's state changes at once; the Status event telling of it comes next.
+        /// </summary>
+        void Become(_DEVICE_STAT state, string description)
+        {
+            Status = state;
+            Then(() => Raise((s, o) => s.Status(o), description));
         }
 
         void Then(Action step)
