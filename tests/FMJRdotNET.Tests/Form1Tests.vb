@@ -26,6 +26,16 @@ Public Class Form1Tests
         Until(Function() form.AxFaxmanJr1.Status = _DEVICE_STAT.DEV_READY AndAlso form.cbSend.Text = "&Send", "the fax")
     End Sub
 
+    ''' <summary>
+    ''' Sends a one-page fax to 5550100 on the first device.
+    ''' </summary>
+    Private Sub SendOneFax()
+        form.cbDevice.PerformClick()
+        form.txtNumber.Text = "5550100"
+        form.txtFiles.Text = MakeFile("a.txt", "a")
+        SendAndWait()
+    End Sub
+
     <Fact>
     Public Sub V1_StartsWithGeneralAndCustomTabs()
         Assert.True(form.Visible)
@@ -107,10 +117,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub V5_LogMsgsWritesEachMessageUnderADateLine()
         form.chkMsgs.CheckState = CheckState.Checked
-        form.cbDevice.PerformClick()
-        form.txtNumber.Text = "5550100"
-        form.txtFiles.Text = MakeFile("a.txt", "a")
-        SendAndWait()
+        SendOneFax()
         form.chkMsgs.CheckState = CheckState.Unchecked
         Dim log As String() = File.ReadAllLines("FMJR_Msgs.txt")
         Assert.Equal("", log(0))
@@ -121,10 +128,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub V6_LogStatusWritesEachStatusUnderADateLine()
         form.chkStatus.CheckState = CheckState.Checked
-        form.cbDevice.PerformClick()
-        form.txtNumber.Text = "5550100"
-        form.txtFiles.Text = MakeFile("a.txt", "a")
-        SendAndWait()
+        SendOneFax()
         form.chkStatus.CheckState = CheckState.Unchecked
         Dim log As String() = File.ReadAllLines("FMJR_Status.txt")
         Assert.True(IsDate(log(1)))
