@@ -219,7 +219,7 @@ namespace Stubs
         /// </summary>
         List<string> Header()
         {
-            List<string> header = new List<string> { "Port: " + Port, "Class: " + (Class == FAX_DEV_CLASS.FAX_20 ? "2.0" : Class == FAX_DEV_CLASS.FAX_2 ? "2" : "1"), "Resolution: " + FaxResolution };
+            List<string> header = new List<string> { "Port: " + Port, "Class: " + Modem.ClassName(Class), "Resolution: " + FaxResolution };
             if (!string.IsNullOrEmpty(LocalID))
                 header.Add("LocalID: " + LocalID);
             if (!string.IsNullOrEmpty(FaxUserData))

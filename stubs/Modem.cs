@@ -47,7 +47,15 @@ namespace Stubs
 
         public bool Supports(FAX_DEV_CLASS fclass)
         {
-            return classes.Contains(fclass == FAX_DEV_CLASS.FAX_1 ? "1" : fclass == FAX_DEV_CLASS.FAX_2 ? "2" : "2.0");
+            return classes.Contains(ClassName(fclass));
+        }
+
+        /// <summary>
+        /// The fax class as the modem names it: 1, 2 or 2.0.
+        /// </summary>
+        public static string ClassName(FAX_DEV_CLASS fclass)
+        {
+            return fclass == FAX_DEV_CLASS.FAX_1 ? "1" : fclass == FAX_DEV_CLASS.FAX_2 ? "2" : "2.0";
         }
     }
 
