@@ -298,7 +298,7 @@ namespace Stubs
                 List<string> pages;
                 try
                 {
-                    pages = Fmf.Read(call);
+                    pages = Fmf.Pages(call, true);
                 }
                 catch (COMException e)
                 {

@@ -38,7 +38,7 @@ namespace Stubs
             return files.Split('+').SelectMany(f => Pages(f, true)).ToList();
         }
 
-        static List<string> Pages(string file, bool fmf)
+        public static List<string> Pages(string file, bool fmf)
         {
             if (!File.Exists(file))
                 throw Error(_FAXERROR.FAXERR_FILE, "Cannot open " + file);
