@@ -28,6 +28,7 @@ Partial Public Class Form1
         End If
 
         fsi = AxFaxFinder1(Found)
+        Found = Found + 1
         ' SelectedText inserts at the caret, so repeated clicks add to the text rather than
         ' replacing it.
         txtDevice.SelectedText = "Port " + Str(fsi.Port)

@@ -44,9 +44,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V2_DeviceShowsTheFirstDeviceAndSetsPort()
+    Public Sub V2_DeviceGoesThroughTheDevicesAndSetsPort()
         form.cbDevice.PerformClick()
         Assert.Equal("Port  1 Supports Class1Class2", form.txtDevice.Text)
+        Assert.Equal(1S, form.AxFaxmanJr1.Port)
+        form.cbDevice.PerformClick()
+        Assert.Equal("Port  1 Supports Class1Class2Port  3 Supports Class20", form.txtDevice.Text)
+        Assert.Equal(3S, form.AxFaxmanJr1.Port)
+        form.cbDevice.PerformClick()
         Assert.Equal(1S, form.AxFaxmanJr1.Port)
 
         Environment.SetEnvironmentVariable("FAXMODEMS", "")
