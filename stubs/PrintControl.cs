@@ -60,7 +60,7 @@ namespace Stubs
                 int pages = 0;
                 try
                 {
-                    List<string> document = Fmf.Import(job);
+                    List<string> document = Fmf.Pages(job, false);
                     Fmf.Write(name, new string[0], document);
                     pages = document.Count;
                 }
