@@ -164,6 +164,9 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                // Null before the first add and after the last removal.
+                if (m_aEventSinkHelpers == null)
+                    return;
                 // The count is taken before RemoveAt shrinks the list. That is only sound because
                 // the loop breaks right after a removal.
                 int aCount = m_aEventSinkHelpers.Count;
@@ -233,6 +236,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -293,6 +298,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -353,6 +360,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -413,6 +422,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -473,6 +484,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -533,6 +546,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -593,6 +608,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {
@@ -653,6 +670,8 @@ namespace FaxmanJr
             Monitor.Enter(this);
             try
             {
+                if (m_aEventSinkHelpers == null)
+                    return;
                 int aCount = m_aEventSinkHelpers.Count;
                 for (int iIndex = 0; iIndex < aCount; iIndex++)
                 {

@@ -157,5 +157,13 @@ namespace FaxTests
             Assert.Equal(5, added.Port);
             Assert.Equal(new[] { false, true, false }, new[] { added.bClass1, added.bClass2, added.bClass20 }.Select(c => c != 0));
         }
+
+        [Fact]
+        public void L8_RemovingAHandlerThatWasNeverAddedLeavesTheProviderAlone()
+        {
+            Type type = typeof(_FaxManJrEvents_Event).Assembly.GetType("FaxmanJr._FaxManJrEvents_EventProvider");
+            _FaxManJrEvents_Event provider = (_FaxManJrEvents_Event)Activator.CreateInstance(type, new object[] { null });
+            provider.ReceiveFileName -= status => { };
+        }
     }
 }
