@@ -48,7 +48,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cbFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbFile.Click
-        FD1.DefaultExt = "*.fmf"
+        FD1.DefaultExt = "fmf"
         FD1.ShowDialog()
 
         If FD1.FileName <> "" Then
@@ -158,7 +158,7 @@ Partial Public Class Form1
                 .SelectedIndex = 0
             End With
         End If
-        ComboBox1.Focus()
+        If Not TabPage2.ContainsFocus Then ComboBox1.Focus()
     End Sub
 
     Private Sub GetCP()
