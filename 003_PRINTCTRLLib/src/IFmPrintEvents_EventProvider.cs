@@ -32,12 +32,12 @@ namespace PRINTCTRLLib
 		private void Init()
 		{
 			UCOMIConnectionPoint pConnectionPoint = null;
-			Guid theGuid = new Guid(unchecked((int) 0xE3BDB1C3), unchecked((short) 0x49AA), 
-				unchecked((short) 0x11D2), 
-				unchecked((byte) 0xB9), unchecked((byte) 0x6B), 0x00, 0xA0, 0x24, 0x3D, 0x54, 0xA2);
+			Guid theGuid = new Guid(unchecked((int) 0xE3BDB1C3), 0x49AA, 
+				0x11D2, 
+				0xB9, 0x6B, 0x00, 0xA0, 0x24, 0x3D, 0x54, 0xA2);
 			// Only the connection point for this one outgoing interface is looked up and kept.
 			m_ConnectionPointContainer.FindConnectionPoint(ref theGuid, out pConnectionPoint);
-			m_ConnectionPoint = (UCOMIConnectionPoint) pConnectionPoint;
+			m_ConnectionPoint = pConnectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
 

@@ -120,7 +120,7 @@ namespace FaxmanJr
             Guid aGuid = new Guid("FAE5F620-4CA5-11D1-BA12-00002149093D");
             // Use the cached container
             m_ConnectionPointContainer.FindConnectionPoint(ref aGuid, out aPoint);
-            m_ConnectionPoint = (UCOMIConnectionPoint)aPoint;
+            m_ConnectionPoint = aPoint;
             // A fresh list is made each time because the last remove_ call sets the list to null
             // together with the connection point.
             m_aEventSinkHelpers = new ArrayList();
@@ -837,7 +837,8 @@ namespace FaxmanJr
         /// The wait time is a 32-bit int, unlike the short ring count on Receive.
         /// </summary>
         [DispId(0x26), MethodImpl(MethodImplOptions.InternalCall)]
-        public virtual extern void WaitForEvent([In] int lWaitTime);        [DispId(1)]
+        public virtual extern void WaitForEvent([In] int lWaitTime);
+        [DispId(1)]
         public virtual extern string FaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(2)]
         public virtual extern string FaxName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -966,7 +967,8 @@ namespace FaxmanJr
         [DispId(0x21), MethodImpl(MethodImplOptions.InternalCall)]
         void Listen();
         [DispId(0x26), MethodImpl(MethodImplOptions.InternalCall)]
-        void WaitForEvent([In] int lWaitTime);        [DispId(1)]
+        void WaitForEvent([In] int lWaitTime);
+        [DispId(1)]
         string FaxNumber { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(2)]
         string FaxName { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
