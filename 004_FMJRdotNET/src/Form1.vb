@@ -15,7 +15,7 @@ Partial Public Class Form1
 #Region "Start Form"
     Dim Found As Integer
     Private Sub cbDevice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDevice.Click
-        Dim fsi As FaxmanJr.DeviceDesc
+        Dim device As FaxmanJr.DeviceDesc
 
         If AxFaxFinder1.DeviceCount = 0 Then
             txtDevice.Text = "No Devices Detected."
@@ -27,21 +27,21 @@ Partial Public Class Form1
             Found = 0
         End If
 
-        fsi = AxFaxFinder1(Found)
+        device = AxFaxFinder1(Found)
         Found = Found + 1
         ' SelectedText inserts at the caret, so repeated clicks add to the text rather than
         ' replacing it.
-        txtDevice.SelectedText = "Port " + Str(fsi.Port)
+        txtDevice.SelectedText = "Port " + Str(device.Port)
 
-        AxFaxmanJr1.Port = fsi.Port
+        AxFaxmanJr1.Port = device.Port
         txtDevice.SelectedText = " Supports "
-        If fsi.bClass1 <> 0 Then
+        If device.bClass1 <> 0 Then
             txtDevice.SelectedText = "Class1"
         End If
-        If fsi.bClass2 <> 0 Then
+        If device.bClass2 <> 0 Then
             txtDevice.SelectedText = "Class2"
         End If
-        If fsi.bClass20 <> 0 Then
+        If device.bClass20 <> 0 Then
             txtDevice.SelectedText = "Class20"
         End If
 
@@ -62,7 +62,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cbSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbSend.Click
-        If Not AxFaxmanJr1.Status = 1 And AxFaxmanJr1.Status = 3 Then
+        If Not AxFaxmanJr1.Status = FaxmanJr._DEVICE_STAT.DEV_READY And AxFaxmanJr1.Status = FaxmanJr._DEVICE_STAT.DEV_LISTENING Then
             txtMsg.SelectedText = "** DEVICE CURRENTLY IN USE!! **" + vbCrLf
             Exit Sub
         End If
@@ -97,11 +97,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub AxFaxmanJr1_Message(ByVal sender As System.Object, ByVal e As AxFaxmanJr._FaxManJrEvents_MessageEvent) Handles AxFaxmanJr1.Message
-        Dim bRet As Boolean = True
         txtMsg.SelectedText = e.bsMsg
         If e.bNewLine <> 0 Then txtMsg.SelectedText = vbCrLf
-        ' This writes to x only while "Log Msgs" is checked, which is when x is open.
-        If chkMsgs.Checked = bRet Then WriteLog(x, e.bsMsg)
+        ' This writes to msgLog only while "Log Msgs" is checked, which is when msgLog is open.
+        If chkMsgs.Checked Then WriteLog(msgLog, e.bsMsg)
     End Sub
 
     Sub GetCustom()
@@ -111,9 +110,9 @@ Partial Public Class Form1
         AxFaxmanJr1.UserName = tbFrom.Text
 
         ' A selection that matches none of these leaves Class as it was.
-        If cboClass.SelectedItem = "FAX_1" Then AxFaxmanJr1.Class = 1
-        If cboClass.SelectedItem = "FAX_2" Then AxFaxmanJr1.Class = 2
-        If cboClass.SelectedItem = "FAX_20" Then AxFaxmanJr1.Class = 3
+        If cboClass.SelectedItem = "FAX_1" Then AxFaxmanJr1.Class = FaxmanJr.FAX_DEV_CLASS.FAX_1
+        If cboClass.SelectedItem = "FAX_2" Then AxFaxmanJr1.Class = FaxmanJr.FAX_DEV_CLASS.FAX_2
+        If cboClass.SelectedItem = "FAX_20" Then AxFaxmanJr1.Class = FaxmanJr.FAX_DEV_CLASS.FAX_20
 
         ' Empty fields leave the control's current settings unchanged.
         If Me.tbInit.Text <> "" Then AxFaxmanJr1.DeviceInit = Me.tbInit.Text
@@ -129,7 +128,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        If AxFaxmanJr1.Status = 1 Then
+        If AxFaxmanJr1.Status = FaxmanJr._DEVICE_STAT.DEV_READY Then
             cbSend.Text = "&Send"
             ' The timer turns itself off, so it polls only between a completion event and the next
             ' idle status.
@@ -138,7 +137,7 @@ Partial Public Class Form1
     End Sub
     Private Sub AxFaxmanJr1_CompletionStatus(ByVal sender As System.Object, ByVal e As AxFaxmanJr._FaxManJrEvents_CompletionStatusEvent) Handles AxFaxmanJr1.CompletionStatus
         ' Completion only starts the timer. Timer1_Tick then checks Status every 500 ms and
-        ' restores the Send caption once Status is 1.
+        ' restores the Send caption once Status is DEV_READY.
         Timer1.Enabled = True
     End Sub
 
@@ -191,14 +190,13 @@ Partial Public Class Form1
 #End Region
 
 #Region "Logs"
-    Dim myfile As System.IO.FileStream
-    Dim mymsg As System.IO.FileStream
-    Dim w As System.IO.StreamWriter
-    Dim x As System.IO.StreamWriter
+    Dim statusFile As System.IO.FileStream
+    Dim msgFile As System.IO.FileStream
+    Dim statusLog As System.IO.StreamWriter
+    Dim msgLog As System.IO.StreamWriter
 
     Private Sub AxFaxmanJr1_StatusEvent(ByVal sender As System.Object, ByVal e As AxFaxmanJr._FaxManJrEvents_StatusEvent) Handles AxFaxmanJr1.StatusEvent
-        Dim bRet As Boolean = True
-        If chkStatus.Checked = bRet Then WriteLog(w, e.pStatObj.CurrentStatusDesc)
+        If chkStatus.Checked Then WriteLog(statusLog, e.pStatObj.CurrentStatusDesc)
     End Sub
 
     ''' <summary>
@@ -207,43 +205,40 @@ Partial Public Class Form1
     ''' unopened writer.
     ''' </summary>
     Private Sub CheckLogs()
-        Dim bRet As Boolean = True
-        If chkMsgs.Checked = bRet Then StartLog(x)
-        If chkStatus.Checked = bRet Then StartLog(w)
+        If chkMsgs.Checked Then StartLog(msgLog)
+        If chkStatus.Checked Then StartLog(statusLog)
     End Sub
-    Public Sub StartLog(ByVal str As System.IO.StreamWriter)
+    Public Sub StartLog(ByVal writer As System.IO.StreamWriter)
         ' This moves to the end of the stream before the date header, so the header follows any
         ' existing text.
-        str.BaseStream.Seek(0, System.IO.SeekOrigin.End)
-        str.Write(vbCrLf & Date.Now & vbCrLf)
+        writer.BaseStream.Seek(0, System.IO.SeekOrigin.End)
+        writer.Write(vbCrLf & Date.Now & vbCrLf)
     End Sub
 
-    Public Sub WriteLog(ByVal str As System.IO.StreamWriter, ByVal strIn As String)
-        str.WriteLine(strIn)
+    Public Sub WriteLog(ByVal writer As System.IO.StreamWriter, ByVal strIn As String)
+        writer.WriteLine(strIn)
         ' Flushing after every line puts each entry on disk as it is written, without waiting for
         ' the writer to close.
-        str.Flush()
+        writer.Flush()
     End Sub
 
     Private Sub chkStatus_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkStatus.CheckStateChanged
-        Dim bRet As Boolean = True
-        If chkStatus.Checked = bRet Then
-            myfile = New System.IO.FileStream("FMJR_Status.txt", IO.FileMode.Append, IO.FileAccess.Write)
-            w = New System.IO.StreamWriter(myfile)
+        If chkStatus.Checked Then
+            statusFile = New System.IO.FileStream("FMJR_Status.txt", IO.FileMode.Append, IO.FileAccess.Write)
+            statusLog = New System.IO.StreamWriter(statusFile)
         Else
             ' Closing the writer also closes its FileStream. Checking the box again reopens the
             ' file in Append mode, so earlier entries are kept.
-            w.Close()
+            statusLog.Close()
         End If
     End Sub
 
     Private Sub chkMsgs_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkMsgs.CheckStateChanged
-        Dim bRet As Boolean = True
-        If chkMsgs.Checked = bRet Then
-            mymsg = New System.IO.FileStream("FMJR_Msgs.txt", IO.FileMode.Append, IO.FileAccess.Write)
-            x = New System.IO.StreamWriter(mymsg)
+        If chkMsgs.Checked Then
+            msgFile = New System.IO.FileStream("FMJR_Msgs.txt", IO.FileMode.Append, IO.FileAccess.Write)
+            msgLog = New System.IO.StreamWriter(msgFile)
         Else
-            x.Close()
+            msgLog.Close()
         End If
     End Sub
 
