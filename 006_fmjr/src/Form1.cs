@@ -37,7 +37,7 @@ namespace fmjr
         private MenuItem mnuUpdate;
         private MenuItem mnuHelpFile;
         private Button mnuDevice;
-		private CoverPage lcp = new CoverPage();
+		private CoverPage coverPage = new CoverPage();
 		/// <summary>
 		/// Required designer variable.
 		/// </summary>
@@ -377,13 +377,13 @@ namespace fmjr
 
 		private void mnuDevice_Click(object sender, System.EventArgs e)
 		{
-			short Dctr = 0;
+			short deviceCount = 0;
 			DeviceDesc dev = null;
 	
 			// The Send button stays disabled until at least one device is found, because the early
 			// return below skips enabling it.
-			Dctr = FF.DeviceCount;
-			if(Dctr == 0)
+			deviceCount = FF.DeviceCount;
+			if(deviceCount == 0)
 			{
 				tbDevice.Text = "No Device Detected!!";
 				return;
@@ -394,7 +394,7 @@ namespace fmjr
 				Sets the appropriate Class and assigns the Port through FaxManJr ActiveX.
 			*/
 			
-			for(short i = 0;i<Dctr;i++)
+			for(short i = 0;i<deviceCount;i++)
 			{
 				dev = FF[i];
 				
@@ -457,9 +457,10 @@ namespace fmjr
 
 		private void cbSend_Click(object sender, System.EventArgs e)
 		{ 
-			if (CheckFiles()==true)
+			if (CheckFiles())
 			{
-				FMJR.SendFax();			}
+				FMJR.SendFax();
+			}
 
 		}
 
@@ -505,15 +506,15 @@ namespace fmjr
 
 		private void mnuCover_Click(object sender, System.EventArgs e)
 		{
-			lcp.Activate();
-			lcp.Visible = true;
+			coverPage.Activate();
+			coverPage.Visible = true;
 		}
 
 		private bool CheckFiles()
 		{
 			// Either a cover page or at least one file is enough to send, but a fax number is
 			// always required.
-			if (lcp.cpname != null || (tbFiles.Text != ""))
+			if (coverPage.cpname != null || (tbFiles.Text != ""))
 			{
 				if (tbFaxNum.Text != "")
 				{
@@ -553,11 +554,11 @@ namespace fmjr
 
 		private void SetCover()
 		{
-			FMJR.FaxCoverPage = lcp.cpname;
-			FMJR.FaxSubject = lcp.subj;
-			FMJR.FaxComments = lcp.comments;
-			FMJR.FaxName = lcp.cpto;
-			FMJR.UserName = lcp.cpfrom;
+			FMJR.FaxCoverPage = coverPage.cpname;
+			FMJR.FaxSubject = coverPage.subj;
+			FMJR.FaxComments = coverPage.comments;
+			FMJR.FaxName = coverPage.cpto;
+			FMJR.UserName = coverPage.cpfrom;
 		}
 
 		private void FMPrint_PrintStart(object sender, AxPRINTCTRLLib.IFmPrintEvents_PrintStartEvent e)
@@ -608,9 +609,9 @@ namespace fmjr
                 return;
             // The import is written to a fresh .fmf name, and that converted file is what gets
             // queued, not the source file.
-            string t = gf.NewName();
-            FMJR.ImportFiles(t, FO.FileName);
-            AddFile(t);
+            string fmfName = gf.NewName();
+            FMJR.ImportFiles(fmfName, FO.FileName);
+            AddFile(fmfName);
         }
 
 		/// <summary>
@@ -664,13 +665,13 @@ namespace fmjr
 
 		public string NewName()
 		{
-			string tmp;
+			string fmfName;
 			// GetTempFileName creates an empty file to reserve a unique name. It is deleted here,
 			// and the .fmf path returned is only a name that nothing has created yet.
-			string Name = System.IO.Path.GetTempFileName();
-			tmp = System.IO.Path.ChangeExtension(Name, ".fmf");
-			System.IO.File.Delete(Name);
-			return tmp;
+			string tempName = System.IO.Path.GetTempFileName();
+			fmfName = System.IO.Path.ChangeExtension(tempName, ".fmf");
+			System.IO.File.Delete(tempName);
+			return fmfName;
 		}
 	}
 

@@ -74,7 +74,7 @@ namespace FaxTests
         public void C4_CoverPageGoesOutWithTheNextFax()
         {
             Menu("mnuCover").PerformClick();
-            fmjr.CoverPage cover = Get<fmjr.CoverPage>(form, "lcp");
+            fmjr.CoverPage cover = Get<fmjr.CoverPage>(form, "coverPage");
             Assert.True(cover.Visible);
             ListBox pages = Get<ListBox>(cover, "lbCover");
             pages.SelectedItem = "Fax.cpe";
@@ -86,7 +86,7 @@ namespace FaxTests
             Assert.False(cover.Visible);
             cover.Close();
             Menu("mnuCover").PerformClick();
-            Assert.Same(cover, Get<fmjr.CoverPage>(form, "lcp"));
+            Assert.Same(cover, Get<fmjr.CoverPage>(form, "coverPage"));
             Assert.True(cover.Visible);
             cover.Close();
 
