@@ -37,14 +37,14 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V1_StartsWithGeneralAndCustomTabs()
+    Public Sub StartsWithGeneralAndCustomTabs()
         Assert.True(form.Visible)
         Assert.Equal("FMJR .NET", form.Text)
         Assert.Equal({"General", "Custom"}, form.TabControl1.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
     End Sub
 
     <Fact>
-    Public Sub V2_DeviceGoesThroughTheDevicesAndSetsPort()
+    Public Sub DeviceGoesThroughTheDevicesAndSetsPort()
         form.cbDevice.PerformClick()
         Assert.Equal("Port  1 Supports Class1Class2", form.txtDevice.Text)
         Assert.Equal(1S, form.AxFaxmanJr1.Port)
@@ -61,7 +61,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V3_FileIsChosenFromTheOpenDialog()
+    Public Sub FileIsChosenFromTheOpenDialog()
         Dim chosen As String = MakeFile("doc.tif")
         ChooseFile(form.FD1, chosen)
         form.cbFile.PerformClick()
@@ -70,7 +70,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V4_SendRefusesThenTakesTheCustomSettings()
+    Public Sub SendRefusesThenTakesTheCustomSettings()
         Dim box As List(Of String) = CloseMessageBox()
         form.cbSend.PerformClick()
         Assert.Equal({"You must enter a fax number."}, box)
@@ -106,7 +106,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V4_CancelStopsTheFax()
+    Public Sub CancelStopsTheFax()
         form.cbDevice.PerformClick()
         form.txtNumber.Text = "5550100"
         form.txtFiles.Text = MakeFile("long.txt", String.Join(vbFormFeed, Enumerable.Range(1, 10)))
@@ -120,7 +120,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V5_LogMsgsWritesEachMessageUnderADateLine()
+    Public Sub LogMsgsWritesEachMessageUnderADateLine()
         form.chkMsgs.CheckState = CheckState.Checked
         SendOneFax()
         form.chkMsgs.CheckState = CheckState.Unchecked
@@ -131,7 +131,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V6_LogStatusWritesEachStatusUnderADateLine()
+    Public Sub LogStatusWritesEachStatusUnderADateLine()
         form.chkStatus.CheckState = CheckState.Checked
         SendOneFax()
         form.chkStatus.CheckState = CheckState.Unchecked
@@ -142,7 +142,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V7_CustomTabListsCoverPagesAndClassesOnce()
+    Public Sub CustomTabListsCoverPagesAndClassesOnce()
         Dim second As String = Path.Combine(Application.StartupPath, "Memo.pg")
         File.WriteAllText(second, "MEMO")
         Try
@@ -159,7 +159,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V8_PrintedDocumentBecomesTheFaxDocument()
+    Public Sub PrintedDocumentBecomesTheFaxDocument()
         Dim printed As String = Application.StartupPath & "\JRdotNET.fmf"
         File.WriteAllText(Path.Combine(Spool, "letter.txt"), "printed one" & vbFormFeed & "printed two")
         Try
@@ -178,7 +178,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub V9_ListenReceivesAndStopEndsListening()
+    Public Sub ListenReceivesAndStopEndsListening()
         form.cbDevice.PerformClick()
         form.cbListen.PerformClick()
         Assert.Equal("S&top", form.cbListen.Text)

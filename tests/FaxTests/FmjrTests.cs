@@ -25,7 +25,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C1_StartsWithMenusReceiveFolderAndBanner()
+        public void StartsWithMenusReceiveFolderAndBanner()
         {
             Assert.Equal("FMJR CSharp", form.Text);
             Assert.Equal(new[] { "&Options", "&Help" }, form.Menu.MenuItems.Cast<MenuItem>().Select(m => m.Text));
@@ -34,7 +34,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C2_DeviceListsClassesOfEveryDeviceAndTakesTheLast()
+        public void DeviceListsClassesOfEveryDeviceAndTakesTheLast()
         {
             Click("mnuDevice");
             Assert.Equal("Class1 Class2 Class20 device found on Port3", Box("tbDevice").Text);
@@ -46,7 +46,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C2_NoDevice()
+        public void DeviceSaysSoWhenThereIsNone()
         {
             System.Environment.SetEnvironmentVariable("FAXMODEMS", "");
             form = Show(new fmjr.Form1());
@@ -56,7 +56,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C3_ClassMenusCheckOneAndUncheck()
+        public void ClassMenusCheckOneAndUncheck()
         {
             Click("mnuDevice");
             Menu("mnuClass1").PerformClick();
@@ -71,7 +71,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C4_CoverPageGoesOutWithTheNextFax()
+        public void CoverPageGoesOutWithTheNextFax()
         {
             Menu("mnuCover").PerformClick();
             fmjr.CoverPage cover = Get<fmjr.CoverPage>(form, "coverPage");
@@ -102,7 +102,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C5_FaxFilesJoinsChosenFilesWithPlus()
+        public void FaxFilesJoinsChosenFilesWithPlus()
         {
             string a = MakeFile("a.fmf"), b = MakeFile("b.tif");
             ChooseFile(Get<OpenFileDialog>(form, "FO"), a);
@@ -113,7 +113,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C6_SendRefusesWhatIsMissingThenSendsEveryPage()
+        public void SendRefusesWhatIsMissingThenSendsEveryPage()
         {
             Click("mnuDevice");
             System.Collections.Generic.List<string> box = CloseMessageBox();
@@ -140,7 +140,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C7_CancelStopsTheFax()
+        public void CancelStopsTheFax()
         {
             Click("mnuDevice");
             Box("tbFiles").Text = MakeFile("long.txt", string.Join("\f", Enumerable.Range(1, 10).Select(i => "page " + i)));
@@ -154,7 +154,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C8_ListenReceivesIntoTheProgramsFolder()
+        public void ListenReceivesIntoTheProgramsFolder()
         {
             Click("mnuDevice");
             Menu("menuItem1").PerformClick();
@@ -173,7 +173,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C9_ImportConvertsIntoNewFmfFiles()
+        public void ImportConvertsIntoNewFmfFiles()
         {
             ChooseFile(Get<OpenFileDialog>(form, "FO"), MakeFile("notes.txt", "one\ftwo\fthree"));
             Menu("mnuImport").PerformClick();
@@ -187,7 +187,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void C10_PrintedDocumentsAreAddedAsNewFmfFiles()
+        public void PrintedDocumentsAreAddedAsNewFmfFiles()
         {
             File.WriteAllText(Path.Combine(Spool, "letter.txt"), "one\ftwo");
             Until(() => Box("tbFiles").Text != "", "the first printed file");

@@ -55,7 +55,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L1_AboutShowsThePrintControlsAboutBox()
+        public void AboutShowsThePrintControlsAboutBox()
         {
             List<string> box = CloseMessageBox();
             print.About();
@@ -66,7 +66,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L2_AppIdIsKeptByThePrintControl()
+        public void AppIdIsKeptByThePrintControl()
         {
             print.AppID = "Billing";
             Assert.Equal("Billing", print.AppID);
@@ -81,7 +81,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L3_ReceiveAnswersAfterThatManyRings()
+        public void ReceiveAnswersAfterThatManyRings()
         {
             COMException refused = Assert.Throws<COMException>(() => fax.Receive(0));
             Assert.Equal((int)FAXJR_ERRORS.FAXJR_ERR_BAD_RINGCOUNT, refused.ErrorCode);
@@ -96,7 +96,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L4_WaitForEventRunsTheControlUpToItsNextEvent()
+        public void WaitForEventRunsTheControlUpToItsNextEvent()
         {
             DateTime start = DateTime.Now;
             fax.WaitForEvent(300);
@@ -114,7 +114,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L5_StatusAndEventsFollowTheSend()
+        public void StatusAndEventsFollowTheSend()
         {
             Send(MakeFile("a.txt", "one\ftwo"));
             Assert.Equal(_DEVICE_STAT.DEV_SENDING, fax.Status);
@@ -126,7 +126,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L6_SettingsReachWhatTheControlSends()
+        public void SettingsReachWhatTheControlSends()
         {
             fax.FaxCoverPage = "Fax.cpe";
             fax.UserCompany = "Acme";
@@ -146,7 +146,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L7_AutoDetectFindsAModemAddedLater()
+        public void AutoDetectFindsAModemAddedLater()
         {
             Assert.Equal(2, finder.DeviceCount);
             Environment.SetEnvironmentVariable("FAXMODEMS", "1:1,2 3:2.0 5:2");
@@ -159,7 +159,7 @@ namespace FaxTests
         }
 
         [Fact]
-        public void L8_RemovingAHandlerThatWasNeverAddedLeavesTheProviderAlone()
+        public void RemovingAHandlerThatWasNeverAddedLeavesTheProviderAlone()
         {
             Type type = typeof(_FaxManJrEvents_Event).Assembly.GetType("FaxmanJr._FaxManJrEvents_EventProvider");
             _FaxManJrEvents_Event provider = (_FaxManJrEvents_Event)Activator.CreateInstance(type, new object[] { null });
