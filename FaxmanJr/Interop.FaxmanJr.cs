@@ -40,12 +40,12 @@ namespace FaxmanJr
         {
         }
         
-        public void ReceiveFileName(FaxStatusObj a)
+        public void ReceiveFileName(FaxStatusObj pStatObj)
         {
             // This sink may have been created for a different event kind, in which case this
             // delegate is null and the call is ignored.
             if (m_ReceiveFileNameDelegate != null)       
-                m_ReceiveFileNameDelegate.Invoke(a);
+                m_ReceiveFileNameDelegate.Invoke(pStatObj);
         }
         
         /// <summary>
@@ -53,57 +53,57 @@ namespace FaxmanJr
         /// must assign it, and whatever it assigns is what the component sees when this call
         /// returns; a sink made for another event kind answers 0.
         /// </summary>
-        public void Ring(out short a)
+        public void Ring(out short pnAction)
         {
-            a = 0;
+            pnAction = 0;
             if (m_RingDelegate != null)       
-                m_RingDelegate.Invoke(out a);
+                m_RingDelegate.Invoke(out pnAction);
         }
         
-        public void CompletionStatus(FaxStatusObj a)
+        public void CompletionStatus(FaxStatusObj pStatObj)
         {
             if (m_CompletionStatusDelegate != null)       
-                m_CompletionStatusDelegate.Invoke(a);
+                m_CompletionStatusDelegate.Invoke(pStatObj);
         }
         
-        public void EndTime(FaxStatusObj a)
+        public void EndTime(FaxStatusObj pStatObj)
         {
             if (m_EndTimeDelegate != null)       
-                m_EndTimeDelegate.Invoke(a);
+                m_EndTimeDelegate.Invoke(pStatObj);
         }
         
-        public void StartTime(FaxStatusObj a)
+        public void StartTime(FaxStatusObj pStatObj)
         {
             if (m_StartTimeDelegate != null)       
-                m_StartTimeDelegate.Invoke(a);
+                m_StartTimeDelegate.Invoke(pStatObj);
         }
         
-        public void Pages(FaxStatusObj a)
+        public void Pages(FaxStatusObj pStatObj)
         {
             if (m_PagesDelegate != null)       
-                m_PagesDelegate.Invoke(a);
+                m_PagesDelegate.Invoke(pStatObj);
         }
         
-        public void NegotiatedParms(FaxStatusObj a)
+        public void NegotiatedParms(FaxStatusObj pStatObj)
         {
             if (m_NegotiatedParmsDelegate != null)       
-                m_NegotiatedParmsDelegate.Invoke(a);
+                m_NegotiatedParmsDelegate.Invoke(pStatObj);
         }
         
         /// <summary>
         /// Message carries a string and a short rather than a FaxStatusObj, unlike every other
         /// event here.
         /// </summary>
-        public void Message(string a, short b)
+        public void Message(string bsMsg, short bNewLine)
         {
             if (m_MessageDelegate != null)       
-                m_MessageDelegate.Invoke(a, b);
+                m_MessageDelegate.Invoke(bsMsg, bNewLine);
         }
         
-        public void Status(FaxStatusObj a)
+        public void Status(FaxStatusObj pStatObj)
         {
             if (m_StatusDelegate != null)       
-                m_StatusDelegate.Invoke(a);
+                m_StatusDelegate.Invoke(pStatObj);
         }
     }
     
